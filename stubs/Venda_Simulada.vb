@@ -106,7 +106,7 @@ Public Class Venda_Simulada
     End Function
 
     Public Function Aplicar_Desconto_Percentual_Geral(Itens_Para_Associar As IEnumerable(Of IMecanica_Promocao_Dinamica_Itens_Aplicaveis), Desconto_Percentual As Decimal) As Decimal Implements IMecanica_Promocao_Dinamica_Base.Aplicar_Desconto_Percentual_Geral
-        Return Itens_Para_Associar.ToList().Sum(Function(Item) Item.Aplicar_Desconto_Percentual(Desconto_Percentual))
+        Return Itens_Para_Associar.Sum(Function(Item) Item.Aplicar_Desconto_Percentual(Desconto_Percentual))
     End Function
 
     ' Spreads Desconto_Valor over the items in proportion to their total without discount.
