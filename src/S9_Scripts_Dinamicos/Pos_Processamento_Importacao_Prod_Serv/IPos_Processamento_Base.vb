@@ -1,4 +1,3 @@
-Imports S9_Scripts_Dinamicos.Mecanica_Promocao_Dinamica
 Namespace Global.S9_Scripts_Dinamicos.Pos_Processamento_Importacao_Prod_Serv
 
 ''' <summary>
